@@ -29,18 +29,17 @@ Public Class Main
     End Sub
 
     Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
-        If PortName.SelectedIndex > 0 Then
+        If PortName.SelectedIndex >= 0 Then
             If (SerialPort1.IsOpen = True) Then
                 SerialPort1.Close()
             End If
-            SerialPort1.BaudRate = 57600
+            SerialPort1.BaudRate = CInt(Baud.Text)
             SerialPort1.PortName = CType(PortName.SelectedItem, String)
             Try
                 SerialPort1.Open()
                 SerialPort1.WriteLine("remote")
             Catch
-                ' If the port fails to open, the selection is reset to index 0, which the check
-                ' above never accepts.
+                ' If the port fails to open, the selection is reset to the first entry.
                 PortName.SelectedIndex = 0
             End Try
         End If
