@@ -71,8 +71,8 @@ Public Class Main
 
         ' The path is relative, so the month and day folders are created under the current working
         ' directory.
-        dirName = year & month.ToString("D2") & "\\" & year & month.ToString("D2") & day.ToString("D2")
-        fileName = dirName & "\\" & month.ToString("D2") & day.ToString("D2") & hour.ToString("D2") & minute.ToString("D2") & ".csv"
+        dirName = year & month.ToString("D2") & Path.DirectorySeparatorChar & year & month.ToString("D2") & day.ToString("D2")
+        fileName = dirName & Path.DirectorySeparatorChar & month.ToString("D2") & day.ToString("D2") & hour.ToString("D2") & minute.ToString("D2") & ".csv"
 
         If Directory.Exists(dirName) = False Then
             Directory.CreateDirectory(dirName)

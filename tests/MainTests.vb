@@ -34,6 +34,16 @@ Public Class MainTests
         Assert.Equal("remote", logger.ReadLine())
     End Sub
 
+    ' Mono never raises DataReceived, so this raises it as the runtime does: through the port's own
+    ' OnDataReceived on a worker thread, while this thread runs the window's messages.
+    Private Sub RaiseDataReceived()
+        Dim args = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {SerialData.Chars}, Nothing)
+        Dim raising = Task.Run(Sub() GetType(SerialPort).GetMethod("OnDataReceived", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(form.SerialPort1, {args}))
+        Do Until raising.Wait(10)
+            Application.DoEvents()
+        Loop
+    End Sub
+
     <Fact>
     Public Sub StartShowsTheMainWindow()
         Assert.True(form.Visible)
@@ -80,5 +90,38 @@ Public Class MainTests
         form.CloseButton.PerformClick()
         Assert.False(form.SerialPort1.IsOpen)
         Assert.True(form.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedRecordsAreFiledInTheirHalfHourFiles()
+        Dim workDir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim savedDir = Directory.GetCurrentDirectory()
+        Directory.CreateDirectory(workDir)
+        Directory.SetCurrentDirectory(workDir)
+        Try
+            StartOnLogger()
+            Dim expected As New Dictionary(Of String, String)
+            For Each record In {"1,23.4,5", "2,23.5,6"}
+                Dim before = Now.AddSeconds(-1)
+                logger.WriteLine(record)
+                RaiseDataReceived()
+                Dim stamp = form.RcvMsg.Lines(0)
+                Dim time = CDate(stamp.Substring(0, stamp.LastIndexOf(".")))
+                Assert.InRange(time, before, Now)
+                Assert.Matches("\.\d{3}$", stamp)
+                Assert.Equal(record.Split(","c), form.RcvMsg.Lines.Skip(1))
+                Dim name = Path.Combine(time.ToString("yyyyMM"), time.ToString("yyyyMMdd"), time.ToString("MMddHH") & If(time.Minute < 30, "00", "30") & ".csv")
+                Dim content As String = Nothing
+                expected.TryGetValue(name, content)
+                expected(name) = content & stamp & "," & record & vbLf
+            Next
+            For Each pair In expected
+                Assert.Equal(pair.Value, File.ReadAllText(pair.Key))
+            Next
+            Assert.Equal(expected.Count, Directory.GetFiles(workDir, "*", SearchOption.AllDirectories).Length)
+        Finally
+            Directory.SetCurrentDirectory(savedDir)
+            Directory.Delete(workDir, True)
+        End Try
     End Sub
 End Class
