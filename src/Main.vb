@@ -95,14 +95,22 @@ Public Class Main
         Dim tmp As Date
         Dim tm As Int32
 
-        tmp = Now()
-        tm = tmp.Millisecond
-        ' This handler runs off the UI thread. The timestamp is taken before ReadLine, which
-        ' blocks until a full line arrives.
-        CsvInfo = tmp & "." & tm.ToString("D3") & "," & SerialPort1.ReadLine()
-        SaveDataIntoFile(tmp, CsvInfo)
-        ' Invoke marshals the update to the UI thread and waits until it finishes.
-        Invoke(UpdateRcvMsgDelegate, CsvInfo)
+        Try
+            ' One event can stand for several lines, so every line that has arrived is read.
+            Do
+                tmp = Now()
+                tm = tmp.Millisecond
+                ' This handler runs off the UI thread. The timestamp is taken before ReadLine, which
+                ' blocks until a full line arrives.
+                CsvInfo = tmp & "." & tm.ToString("D3") & "," & SerialPort1.ReadLine()
+                SaveDataIntoFile(tmp, CsvInfo)
+                ' BeginInvoke posts the update to the UI thread without waiting for it, since closing
+                ' the port waits for this handler.
+                BeginInvoke(UpdateRcvMsgDelegate, CsvInfo)
+            Loop While SerialPort1.BytesToRead > 0
+        Catch When Not SerialPort1.IsOpen
+            ' The port was closed while the handler read from it: collection has stopped.
+        End Try
     End Sub
 
     Private Sub StopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
