@@ -38,8 +38,10 @@ Public Class Main
             Try
                 SerialPort1.Open()
                 SerialPort1.WriteLine("remote")
-            Catch
-                ' If the port fails to open, the selection is reset to the first entry.
+            Catch ex As Exception
+                ' If the port fails to open, the reason is shown and the selection is reset to the
+                ' first entry.
+                RcvMsg.Text = ex.Message
                 PortName.SelectedIndex = 0
             End Try
         End If
