@@ -18,13 +18,11 @@ Public Class Main
     Private Sub PortName_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PortName.DropDown
         Dim PortNames As String()
         Dim ListNum As Integer
-        Dim PortNameStr As String
 
         PortName.Items.Clear()
         PortNames = SerialPort.GetPortNames()
         For ListNum = 0 To PortNames.Length - 1
-            PortNameStr = PortNames(ListNum)
-            PortName.Items.Add(PortNameStr)
+            PortName.Items.Add(PortNames(ListNum))
         Next
     End Sub
 
