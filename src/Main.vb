@@ -93,16 +93,14 @@ Public Class Main
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         Dim CsvInfo As String
         Dim received As Date
-        Dim tm As Int32
 
         Try
             ' One event can stand for several lines, so every line that has arrived is read.
             Do
                 received = Now()
-                tm = received.Millisecond
                 ' This handler runs off the UI thread. The timestamp is taken before ReadLine, which
                 ' blocks until a full line arrives.
-                CsvInfo = received & "." & tm.ToString("D3") & "," & SerialPort1.ReadLine()
+                CsvInfo = received & "." & received.Millisecond.ToString("D3") & "," & SerialPort1.ReadLine()
                 SaveDataIntoFile(received, CsvInfo)
                 ' BeginInvoke posts the update to the UI thread without waiting for it, since closing
                 ' the port waits for this handler.
